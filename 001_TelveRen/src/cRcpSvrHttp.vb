@@ -41,6 +41,15 @@ Partial Public Class cRcpSvrHttp
     Private WithEvents m_oDefragLines As cDefragLines
 
 
+    ''' <summary>
+    ''' A server without root folder: only modules answering through TcpMgr serve content.
+    ''' </summary>
+    Public Sub New()
+        m_oDefragLines = New cDefragLines
+        AddHandler evTcpIncomingData, AddressOf EventhandlerTcpIncomingData
+        AddHandler evDispose, AddressOf EventhandlerDispose
+    End Sub
+
     Public Sub New(ByVal sHttpRootDir As String)
         MyClass.New()
         RalvibexVb_AddBackslash(sHttpRootDir)
