@@ -68,16 +68,6 @@ Public Class frmMain
         sVal = RalvibexVb_CmdLineArgs.GetValue("udp_encoding", "")
         If Len(sVal) Then Me.encselUdp.SelectEncodingByName(sVal)
 
-        ' Receive into the file given here:
-        sVal = RalvibexVb_CmdLineArgs.GetValue("receive_into_file", "")
-        If Len(sVal) Then
-            ' Show file name in label control:
-            Me.labFileNameRcv.Text = sVal
-            Me.labFileNameRcv.Visible = True
-            ' Cyan background indicates receiving into file:
-            Me.cbReceiveDataIntoFile.BackColor = Color.Cyan
-        End If
-
         ' Select provided listening IP address:
         sVal = RalvibexVb_CmdLineArgs.GetValue("receive_address", "")
         If Len(sVal) Then
@@ -91,6 +81,16 @@ Public Class frmMain
             Me.comboUdpPort.Text = sVal
             ' Simulate click on "Reception" button:
             Me.cbReceive.PerformClick()
+        End If
+
+        ' Receive into the file given here (after the address and port, whose reset would end it):
+        sVal = RalvibexVb_CmdLineArgs.GetValue("receive_into_file", "")
+        If Len(sVal) Then
+            ' Show file name in label control:
+            Me.labFileNameRcv.Text = sVal
+            Me.labFileNameRcv.Visible = True
+            ' Cyan background indicates receiving into file:
+            Me.cbReceiveDataIntoFile.BackColor = Color.Cyan
         End If
 
         '######## SENDING ####################################################
@@ -108,9 +108,9 @@ Public Class frmMain
         sVal = UCase(RalvibexVb_CmdLineArgs.GetValue("send_protocol", ""))
         Select Case sVal
             Case "TCP"
-                Me.rbSndTcp.Select()
+                Me.rbSndTcp.Checked = True
             Case "UDP"
-                Me.rbSndUdp.Select()
+                Me.rbSndUdp.Checked = True
         End Select
         sVal = RalvibexVb_CmdLineArgs.GetValue("send_file", "")
         ' Runs last so that the address, port and protocol options above apply to this send.
