@@ -12,4 +12,5 @@ rc=${PIPESTATUS[0]}
 set -e
 sed -n 's/.*Total: \([0-9]*\), Errors: \([0-9]*\), Failed: \([0-9]*\), Skipped: \([0-9]*\).*/\1 \2 \3 \4/p' "$log" |
   while read -r t e f s; do echo "$((t - f - e - s)) passed, $((f + e)) failed, $s skipped"; done
+rm -f "$log"
 exit $rc
