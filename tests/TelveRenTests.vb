@@ -57,13 +57,13 @@ Public Class TelveRenTests
         Assert.StartsWith("HTTP/1.1 200 OK" & vbCrLf, s)
         Assert.Contains("Content-Type: image/png" & vbCrLf, s)
         Assert.Contains("Content-Length: 5" & vbCrLf, s)
-        Assert.EndsWith(vbCrLf & vbCrLf & ChrW(1) & ChrW(2) & ChrW(3) & ChrW(4) & ChrW(5) & vbCrLf, s)
+        Assert.EndsWith(vbCrLf & vbCrLf & ChrW(1) & ChrW(2) & ChrW(3) & ChrW(4) & ChrW(5), s)
     End Sub
 
     <Fact>
     Public Sub RootServesIndexAndQueryIsSplitOff()
         Dim iPort As Integer = StartServer(m_sRoot)
-        Assert.EndsWith("<p>home</p>" & vbCrLf, Exchange(iPort, "GET / HTTP/1.0" & vbCrLf & vbCrLf))
+        Assert.EndsWith(vbCrLf & vbCrLf & "<p>home</p>", Exchange(iPort, "GET / HTTP/1.0" & vbCrLf & vbCrLf))
         Assert.Contains("Content-Length: 5", Exchange(iPort, "GET /a.png?x=1 HTTP/1.1" & vbCrLf & vbCrLf))
     End Sub
 
@@ -90,7 +90,9 @@ Public Class TelveRenTests
     Public Sub TwoRequestsOnOneConnection()
         Dim s As String = Exchange(StartServer(m_sRoot), "GET /a.png HTTP/1.1" & vbCrLf & vbCrLf, "GET /index.html HTTP/1.1" & vbCrLf & vbCrLf)
         Assert.Equal(2, Split(s, "HTTP/1.1 200 OK").Length - 1)
-        Assert.EndsWith("<p>home</p>" & vbCrLf, s)
+        ' The second response follows the Content-Length bytes of the first at once.
+        Assert.Contains(ChrW(5) & "HTTP/1.1 200 OK", s)
+        Assert.EndsWith(vbCrLf & vbCrLf & "<p>home</p>", s)
     End Sub
 
     Private Sub SupplyContent(ByVal oSvr As cRcpSvrHttp, ByVal sUrl As String, ByVal sMoreParams As String, ByRef btContent() As Byte, ByRef bHandled As Boolean)
@@ -109,7 +111,7 @@ Public Class TelveRenTests
             Dim iPort As Integer = StartServer(Nothing)
             Dim s As String = Exchange(iPort, "GET /dyn.png?v=2 HTTP/1.1" & vbCrLf & vbCrLf)
             Assert.Contains("Content-Type: image/png", s)
-            Assert.EndsWith(vbCrLf & "dynamic" & vbCrLf, s)
+            Assert.EndsWith(vbCrLf & vbCrLf & "dynamic", s)
             Assert.StartsWith("HTTP/1.1 204 No Content", Exchange(iPort, "GET /taken HTTP/1.1" & vbCrLf & vbCrLf))
         Finally
             RemoveHandler TcpMgr.evHttpRequest, AddressOf SupplyContent

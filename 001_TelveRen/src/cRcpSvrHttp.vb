@@ -212,7 +212,6 @@ Partial Public Class cRcpSvrHttp
                 ' Successful responses keep the connection open for further requests.
                 SendHttpStatus("200 OK", False, oMoreParams.ToString)
                 TcpSend(btContent)   'Binary!
-                TcpSend(vbCrLf)
                 LogMgr.LogMsg(Me, "cRcpSvrHttp: data sent!", LogLevels.Contents)
             End If
         End If

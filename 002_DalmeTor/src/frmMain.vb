@@ -238,14 +238,15 @@ Public Class frmMain
 
     ''' <summary>
     ''' The file write runs first, then display, then forwarding. A file is written only while the
-    ''' label is visible, names a file and the datagram is not empty.
+    ''' label is visible, names a file and the datagram is not empty; after a failed write the label
+    ''' shows the error in Red, and nothing more is written until recording is stopped.
     ''' </summary>
     Private Sub ctlUdpSockRcv_evReceive(ByVal sender As TelveRen.ctlUdpSock, ByVal aby() As Byte) Handles ctlUdpSockRcv.evUdpDataArrival
         Dim sDat As String
         Dim sErr As String
 
         ' Store data into file if required:
-        If Me.labFileNameRcv.Visible = True AndAlso Len(Me.labFileNameRcv.Text) AndAlso aby.Length Then
+        If Me.labFileNameRcv.Visible = True AndAlso Len(Me.labFileNameRcv.Text) AndAlso aby.Length AndAlso Me.labFileNameRcv.BackColor <> Color.Red Then
             sErr = ""
             If RalvibexVb_FileWrite(aby, Me.labFileNameRcv.Text, True, True, IO.FileMode.Append, sErr) Then Me.m_bReceivedDataStoredIntoFile = True
             If Len(sErr) Then
@@ -298,6 +299,7 @@ Public Class frmMain
     Private Sub StopReceiveDataIntoFile()
         Me.labFileNameRcv.Text = ""
         Me.labFileNameRcv.Visible = False
+        Me.labFileNameRcv.BackColor = System.Drawing.Color.Cyan
         If Me.m_bReceivedDataStoredIntoFile Then
             Me.m_bReceivedDataStoredIntoFile = False
             Me.cbReceiveDataIntoFile.BackColor = System.Drawing.Color.Lime
