@@ -220,9 +220,10 @@ Public Class DalmeTorTests
         Dim sRcvFile As String = IO.Path.GetTempFileName
         IO.File.WriteAllText(sSendFile, "from file")
         IO.File.Delete(sRcvFile)
-        Dim oProc As Process = Process.Start(New ProcessStartInfo("mono", """" & GetType(frmMain).Assembly.Location & """ logging=1 forward=1 MTU=4 udp_encoding=65001" &
+        Dim fnStart As Func(Of String, Process) = Function(sArgs) Process.Start(New ProcessStartInfo("mono", """" & GetType(frmMain).Assembly.Location & """ " & sArgs) With {.UseShellExecute = False})
+        Dim oProc As Process = fnStart("logging=1 forward=1 MTU=4 udp_encoding=65001" &
             " receive_into_file=" & sRcvFile & " receive_address=127.0.0.1 receive_port=" & iRcvPort &
-            " send_to_address=127.0.0.1 send_to_port=" & PeerPort & " send_protocol=udp send_file=" & sSendFile) With {.UseShellExecute = False})
+            " send_to_address=127.0.0.1 send_to_port=" & PeerPort & " send_protocol=udp send_file=" & sSendFile)
         Dim oProcTcp As Process = Nothing, oListener As New TcpListener(IPAddress.Loopback, 0)
         Try
             m_oPeer.Client.ReceiveTimeout = 20000
@@ -234,11 +235,12 @@ Public Class DalmeTorTests
             WaitFor(Function() IO.File.Exists(sRcvFile) AndAlso IO.File.ReadAllText(sRcvFile) = "ü")
             ' send_protocol=tcp sends the file over TCP.
             oListener.Start()
-            oProcTcp = Process.Start(New ProcessStartInfo("mono", """" & GetType(frmMain).Assembly.Location & """ send_to_address=127.0.0.1 send_to_port=" &
-                CType(oListener.LocalEndpoint, IPEndPoint).Port & " send_protocol=tcp send_file=" & sSendFile) With {.UseShellExecute = False})
+            oProcTcp = fnStart("send_to_address=127.0.0.1 send_to_port=" & CType(oListener.LocalEndpoint, IPEndPoint).Port & " send_protocol=tcp send_file=" & sSendFile)
             Dim oAccept As Threading.Tasks.Task(Of TcpClient) = oListener.AcceptTcpClientAsync
             Assert.True(oAccept.Wait(20000))
-            Assert.Equal("from file", New IO.StreamReader(oAccept.Result.GetStream).ReadToEnd)
+            Using oClient As TcpClient = oAccept.Result
+                Assert.Equal("from file", New IO.StreamReader(oClient.GetStream).ReadToEnd)
+            End Using
         Finally
             oProc.Kill()
             If oProcTcp IsNot Nothing Then oProcTcp.Kill()
