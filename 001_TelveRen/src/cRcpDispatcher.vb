@@ -1,7 +1,6 @@
 ' Ties one TCP connection to a list of protocol handlers: each handler is initialised with the
 ' connection when the dispatcher is built or when it is added later. Disposing the dispatcher
 ' disposes every handler except one optional handler.
-Imports RalvibexVbLib.cSampleClass
 Imports RalvibexVbLib
 
 ''' <remarks>
@@ -31,12 +30,12 @@ Public Class cRcpDispatcher
         End If
     End Sub
 
-    Friend Sub Dispose(Optional ByVal oExeptThisRcpFromClose As IRcp = Nothing)
+    Friend Sub Dispose(Optional ByVal oExceptThisRcpFromClose As IRcp = Nothing)
         If ObjDisposed(Me, m_bDisposed) Then Exit Sub
         For Each oRcp As IRcp In m_loIRcp
             ' The excepted handler is left entirely untouched, and the others have
             ' DisconnectTcpAtDispose cleared before their Dispose.
-            If oRcp IsNot oExeptThisRcpFromClose Then
+            If oRcp IsNot oExceptThisRcpFromClose Then
                 oRcp.DisconnectTcpAtDispose = False
                 oRcp.Dispose()
             End If

@@ -73,8 +73,7 @@ Partial Public Class cRcpSvrHttp
             ' plus CR match only after the second chunk, because GetPathFromUrl needs the CR.
             Static soData As New StringBuilder
             soData.Append(sData)
-            Dim sTemp As String = soData.ToString
-            If Len(GetPathFromUrl(sTemp)) Then
+            If Len(GetPathFromUrl(soData.ToString)) Then
                 bThisIsForMe = True
                 'Now set the static variable, so that this code is no longer executed after detecting the first GET
                 bIsForMe = True
@@ -117,12 +116,12 @@ Partial Public Class cRcpSvrHttp
 
                 'Announce the URL, so it can be modified by other modules, for example by a battery heat pump.
                 Dim btContent() As Byte = Nothing
-                Dim bDoNotTheSvrrequestAreHandledElsewhere As Boolean = False
+                Dim bHandledElsewhere As Boolean = False
                 ' Other modules may fill btContent, or set the flag to say they answer the request
                 ' themselves.
-                TcpMgr.TelveRen_AnnounceHttpRequest(Me, sUrl, sMoreParams, btContent, bDoNotTheSvrrequestAreHandledElsewhere)
+                TcpMgr.TelveRen_AnnounceHttpRequest(Me, sUrl, sMoreParams, btContent, bHandledElsewhere)
 
-                If bDoNotTheSvrrequestAreHandledElsewhere Then Exit Sub
+                If bHandledElsewhere Then Exit Sub
                 'Standard situation: This svr should deliver the content
                 If btContent Is Nothing Then
                     'Do we know and allow the root dir (otherwise only external modules are allowed to handle the HTTP request.
@@ -222,22 +221,22 @@ Partial Public Class cRcpSvrHttp
     ''' </summary>
     ''' <remarks>Save the HTTP-version for later use in SendHttpStatus()</remarks>
     Private Function GetPathFromUrl(ByRef sData As String) As String
-        ' InStr is 1-based. For "GET /a HTTP/1.1"+CR: i1=1, i2=7, and i3=16, so i4=3 gives version
-        ' "1.1". i5=1 then gives path "a", without the leading slash.
-        Dim i1 As Integer = InStr(sData, cnstGet)
-        If i1 = 1 Then
-            Dim i2 As Integer = InStr(i1, sData, cnstHttp)
-            If i2 > i1 Then
-                Dim i3 As Integer = InStr(i2, sData, vbCr)
-                If i3 > i2 Then
-                    Dim i4 As Integer = i3 - i2 - Len(cnstHttp)
+        ' InStr is 1-based. For "GET /a HTTP/1.1"+CR: iGet=1, iHttp=7, and iCr=16, so iVerLen=3
+        ' gives version "1.1". iPathLen=1 then gives path "a", without the leading slash.
+        Dim iGet As Integer = InStr(sData, cnstGet)
+        If iGet = 1 Then
+            Dim iHttp As Integer = InStr(iGet, sData, cnstHttp)
+            If iHttp > iGet Then
+                Dim iCr As Integer = InStr(iHttp, sData, vbCr)
+                If iCr > iHttp Then
+                    Dim iVerLen As Integer = iCr - iHttp - Len(cnstHttp)
                     ' Only versions of 2 to 5 characters are accepted; anything else is not
                     ' treated as a GET.
-                    If i4 > 1 And i4 < 6 Then
+                    If iVerLen > 1 And iVerLen < 6 Then
                         'Ok save the version 
-                        m_sHttpVer = sData.Substring(i2 + Len(cnstHttp) - 1, i4)
-                        Dim i5 As Integer = i2 - i1 - Len(cnstGet) - 1
-                        Dim sPath As String = sData.Substring(i1 + Len(cnstGet), i5)
+                        m_sHttpVer = sData.Substring(iHttp + Len(cnstHttp) - 1, iVerLen)
+                        Dim iPathLen As Integer = iHttp - iGet - Len(cnstGet) - 1
+                        Dim sPath As String = sData.Substring(iGet + Len(cnstGet), iPathLen)
                         ' A path containing CR or LF is rejected before it is decoded.
                         If InStr(sPath, vbCr) = 0 And InStr(sPath, vbLf) = 0 Then
                             sPath = System.Uri.UnescapeDataString(sPath)

@@ -24,9 +24,3 @@ Public Module cObjectMgr
         If oDisp IsNot Nothing Then oDisp.Dispose()
     End Sub
 End Module
-
-''' <summary>
-''' Imported by TelveRen; it calls no member of it.
-''' </summary>
-Public Class cSampleClass
-End Class
