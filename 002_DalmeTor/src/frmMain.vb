@@ -33,7 +33,7 @@ Public Class frmMain
 
         ' Append host name and IP addresses to form header:
         ' #####################################################################################
-        sTitle = "Melnorel UDP-Tester " & Application.ProductVersion.ToString
+        sTitle = "Melnorel UDP-Tester " & Application.ProductVersion
         Try
             sTitle &= " on " & Net.Dns.GetHostName & " (" & sAddresses & ")"
         Catch ex As Exception
@@ -218,8 +218,7 @@ Public Class frmMain
         Me.OpenFileDialog1.CheckPathExists = True
         Me.OpenFileDialog1.CheckFileExists = True
         If Me.OpenFileDialog1.ShowDialog() = DialogResult.OK Then
-            Dim b As Boolean = SendFile(Me.OpenFileDialog1.FileName)
-            If Not b Then
+            If Not SendFile(Me.OpenFileDialog1.FileName) Then
                 ' False means only that nothing was read. A failed send shows as a Red button
                 ' without a message.
                 MsgBox("Could not read file '" & Me.OpenFileDialog1.FileName & "' or file was empty.", MsgBoxStyle.Information, "Send data from file")
@@ -241,7 +240,7 @@ Public Class frmMain
     ''' label is visible, names a file and the datagram is not empty; after a failed write the label
     ''' shows the error in Red, and nothing more is written until recording is stopped.
     ''' </summary>
-    Private Sub ctlUdpSockRcv_evReceive(ByVal sender As TelveRen.ctlUdpSock, ByVal aby() As Byte) Handles ctlUdpSockRcv.evUdpDataArrival
+    Private Sub ctlUdpSockRcv_evUdpDataArrival(ByVal sender As TelveRen.ctlUdpSock, ByVal aby() As Byte) Handles ctlUdpSockRcv.evUdpDataArrival
         Dim sDat As String
         Dim sErr As String
 
